@@ -161,7 +161,7 @@ Public Class ChartView
     End Sub
 
     Public Sub SetRcvData(data As String)
-
+        AddPointToChart(data)
     End Sub
 
     'Chartにデータを追加する。
@@ -182,7 +182,7 @@ Public Class ChartView
                 For i = 0 To Me.Chart1.Series.Count - 1
                     d = 99
                     Try
-                        d = Integer.Parse(val(i))
+                        d = Double.Parse(val(i))
                     Catch ex As Exception
                         d = 99          '99はエラー値
                     End Try

@@ -14,6 +14,7 @@ Public Class RealTimeMode
     Const ERR_SERR As String = "SERR"
     Const ERR_PERR As String = "PERR"
     Private pbHasSaved As Boolean = False
+    Private poChartView As ChartView
 
     ''' <summary>
     ''' True once the first reading has created the file.
@@ -426,7 +427,7 @@ Public Class RealTimeMode
             End If
 
             'In the first receive, create a file from scratch
-            If pnRcvCnt = 1 Then 'Data Count
+            If Not pbHasSaved Then
                 Dim myNow As Date = Now
                 Dim sw As System.IO.StreamWriter
                 sw = New System.IO.StreamWriter(psFileName, False,
@@ -449,6 +450,7 @@ Public Class RealTimeMode
                 sw.Close()
                 sw.Dispose()
             End If
+            If Not IsNothing(poChartView) AndAlso Not poChartView.IsDisposed Then poChartView.SetRcvData(s.Replace(vbCrLf, ""))
         Catch ex As Exception
 
         End Try
@@ -456,7 +458,13 @@ Public Class RealTimeMode
     End Sub
 
     Private Sub btnShowChart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShowChart.Click
-
+        ' One chart window is kept; it is made again only after it has been closed.
+        If IsNothing(poChartView) OrElse poChartView.IsDisposed Then
+            poChartView = New ChartView
+            poChartView.Init()
+            poChartView.SetFileName("")
+        End If
+        poChartView.Show()
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
