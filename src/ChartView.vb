@@ -613,6 +613,8 @@ Public Class ChartView
                 dgvPlotData.Rows(nRow).Cells(Me.clmDateTime.Index).Style.BackColor = Color.LightGray
                 dgvPlotData.Rows(nRow).Cells(Me.clmValue.Index).Style.BackColor = Color.LightGray
                 dgvPlotData.Rows(nRow).Cells(Me.clmClass.Index).Style.BackColor = Color.LightGray
+                ' Mono's grid does not repaint a cell whose style changes, so the whole grid is redrawn.
+                dgvPlotData.Invalidate()
 
                 Dim nCount As Integer
                 ' Counts the rows displayed from the first visible row down, stopping at the first

@@ -140,17 +140,12 @@ Public Class ChartViewTests
         Dim dtNew As New Date(2027, 1, 2, 8, 0, 5)
         WithView("010", Rows(3),
             Sub(v)
-                Using oTimer As New Timer With {.Interval = 100}
-                    AddHandler oTimer.Tick,
-                        Sub()
-                            Dim oEdit = Application.OpenForms.OfType(Of EditDate)().FirstOrDefault()
-                            If oEdit Is Nothing OrElse Not oEdit.Visible Then Exit Sub
-                            oTimer.Stop()
-                            oEdit.dtpDate.Value = dtNew
-                            oEdit.dtpTime.Value = dtNew
-                            oEdit.btnOK.PerformClick()
-                        End Sub
-                    oTimer.Start()
+                Using oAnswer As New ModalAnswerer() With {.OnForm = Sub(f)
+                                                                         Dim oEdit = CType(f, EditDate)
+                                                                         oEdit.dtpDate.Value = dtNew
+                                                                         oEdit.dtpTime.Value = dtNew
+                                                                         oEdit.btnOK.PerformClick()
+                                                                     End Sub}
                     v.btnEditDate.PerformClick()
                 End Using
                 Assert.Equal(TimeText(dtNew), v.lblDate.Text)
