@@ -40,10 +40,6 @@ Public Class ChartView
                 Me.Text = My.Resources.MyRes.CVtitle & " - [受信中のデータ]"
                 Exit Sub
             End If
-            ' This is set before the file is read, so FileName reports the new name even if
-            ' reading or parsing fails below and the grid still shows the earlier data.
-            psFileName = sfn
-
             Me.Text = My.Resources.MyRes.CVtitle & " - [" & System.IO.Path.GetFileName(sfn) & "]"
             Dim s As String
             '文字コードを指定してStreamReaderオブジェクトを作成
@@ -52,13 +48,14 @@ Public Class ChartView
             s = sr.ReadToEnd()
             sr.Close()
             sr.Dispose()
+            psFileName = sfn
 
             'データファイルを画面に表示する。
             FitDataGrid(s)
             'リストデータからChartを更新する。
             UpdateChart()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
     End Sub
 
@@ -228,6 +225,10 @@ Public Class ChartView
             lblDate.Text = ""
             lblInterval.Text = ""
             dgvPlotData.Rows.Clear()
+            pbShowAll = True
+            pnHilightRowIndex = -1
+            pdtMeasDate = Nothing
+            pnInterval = 1
             'dataファイルを分解するオブジェクト。
             For i = 0 To str.Count - 1
                 ln = str(i).Replace(vbCr, "")
@@ -324,10 +325,10 @@ Public Class ChartView
                                 lblInterval.Text = vl(0)
                             End Try
                         End If
-                    ElseIf (InStr(ln, "Strength") Or InStr(ln, "強度")) Then
-                        nd = 1
                     ElseIf InStr(ln, "識別,強度") Then
                         nd = 2
+                    ElseIf (InStr(ln, "Strength") Or InStr(ln, "強度")) Then
+                        nd = 1
                     End If
                 End If
             Next
@@ -352,7 +353,7 @@ Public Class ChartView
         Dim dt As Date
         Try
             If rbDateTime.Checked Then   '日付時刻
-                If Not IsNothing(pdtMeasDate) Then
+                If pdtMeasDate <> Nothing Then
                     If pnInterval > 0 Then
                         ' Example: with a 10 s interval, row 6 is the start plus 60 s.
                         dt = pdtMeasDate.AddSeconds(pnInterval * n)

@@ -163,6 +163,7 @@ Public Class MainForm
                 End If
             End If
             '
+            dlg.Dispose()
             dlg = Nothing
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -224,6 +225,7 @@ Public Class MainForm
                 End If
             End If
             '
+            dlg.Dispose()
             dlg = Nothing
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
@@ -305,7 +307,7 @@ Public Class MainForm
 
         Dim sRoot As String = Application.StartupPath
         '
-        If Strings.Left(sRoot, 1) <> "\" Then
+        If Strings.Right(sRoot, 1) <> "\" Then
             sRoot = sRoot + "\"
         End If
         '

@@ -117,7 +117,13 @@ Public Class MemReadMode
         If psRcvBuf <> "" Then
             nRet = commdlConst.ShowMsgBox(My.Resources.MyRes.MSmbSaveConfirm, MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, My.Resources.MyRes.MSmbSaveTitle)
             If nRet = MsgBoxResult.Yes Then
-                If SaveMemData() Then
+                Dim bSaved As Boolean
+                If commdlConst.gsProductType = "OMX-SR" Then
+                    bSaved = SaveOldMemData()
+                Else
+                    bSaved = SaveMemData()
+                End If
+                If bSaved Then
                     commdlConst.ShowMsgBox(My.Resources.MyRes.MSmbSaveComplete, MsgBoxStyle.Information, My.Resources.MyRes.MSmbSaveTitle)
                 End If
             End If
@@ -439,14 +445,18 @@ Public Class MemReadMode
             lblLamp.BackColor = Color.Orange
             Me.Refresh()
 
+            Dim bSaved As Boolean
             If commdlConst.gsProductType = "OMX-SR" Then
-                SaveOldMemData()
+                bSaved = SaveOldMemData()
             Else
-                SaveMemData()
+                bSaved = SaveMemData()
             End If
-            s = My.Resources.MyRes.MSmbSaveComplete
-            commdlConst.ShowMsgBox(s, MsgBoxStyle.Information, My.Resources.MyRes.MSmbSaveTitle)
-            psRcvBuf = ""
+            ' When saving failed, the data stays buffered and closing offers to save it again.
+            If bSaved Then
+                s = My.Resources.MyRes.MSmbSaveComplete
+                commdlConst.ShowMsgBox(s, MsgBoxStyle.Information, My.Resources.MyRes.MSmbSaveTitle)
+                psRcvBuf = ""
+            End If
             Me.Close()
         End If
     End Sub
@@ -568,6 +578,7 @@ Public Class MemReadMode
                             'ファイル名設定で失敗した場合
                             commdlConst.ShowMsgBox(My.Resources.MyRes.MSFileNameErr & vbCrLf & My.Resources.MyRes.MSFileNameRetry, MsgBoxStyle.OkOnly, "")
                             ' This leaves the loop, so series after this one are not saved.
+                            bRes = False
                             Exit Try
                         End If
 
@@ -600,6 +611,7 @@ Public Class MemReadMode
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            bRes = False
         End Try
 
         Cursor.Current = Cursors.Default
@@ -649,6 +661,7 @@ Public Class MemReadMode
                     If sFileName = "" Then
                         'ファイル名設定で失敗した場合
                         commdlConst.ShowMsgBox(My.Resources.MyRes.MSFileNameErr & vbCrLf & My.Resources.MyRes.MSFileNameRetry, MsgBoxStyle.Critical, "")
+                        bRes = False
                         Exit Try
                     End If
 
@@ -662,10 +675,8 @@ Public Class MemReadMode
                     nPartition = nPartition + 1
                     bHead = True
 
-                    ' VB's / gives a Double, so the quotient is not truncated; the sum is rounded
-                    ' when it is stored back in the Integer. With nSeq 0 and nCount 900, 900/1636
-                    ' + 1 ≈ 1.55, so nSeq becomes 2. With nCount 500, it becomes 1.
-                    nSeq += (((nCount / 1636) + 1))
+                    ' Each partition takes one sequence number per 1636 values, plus one.
+                    nSeq += (((nCount \ 1636) + 1))
                     nCount = 0
 
 
@@ -725,6 +736,7 @@ Public Class MemReadMode
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            bRes = False
         End Try
 
         Cursor.Current = Cursors.Default

@@ -207,7 +207,7 @@ Public Class RealTimeMode
 
                 SerialPort1.Close()
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
             End Try
         End If
         pbFormClosing = False
@@ -407,12 +407,14 @@ Public Class RealTimeMode
 
                     arData(ValueClassPos.Value) = Format(nValue, "0000")
 
-                    nValue = CInt(arData(ValueClassPos.Cls))
+                    If arData(ValueClassPos.Cls) <> "--" Then
+                        nValue = CInt(arData(ValueClassPos.Cls))
 
-                    If nValue > 50 Then nValue = 50
+                        If nValue > 50 Then nValue = 50
 
-                    'Data field is 1 digit.So must be divided by 10
-                    arData(ValueClassPos.Cls) = Format(nValue / 10, "0.0")
+                        'Data field is 1 digit.So must be divided by 10
+                        arData(ValueClassPos.Cls) = Format(nValue / 10, "0.0")
+                    End If
 
                     s = arData(ValueClassPos.Value) & "," & arData(ValueClassPos.Cls)
                 End If
@@ -429,30 +431,26 @@ Public Class RealTimeMode
             'In the first receive, create a file from scratch
             If Not pbHasSaved Then
                 Dim myNow As Date = Now
-                Dim sw As System.IO.StreamWriter
-                sw = New System.IO.StreamWriter(psFileName, False,
+                Using sw As New System.IO.StreamWriter(psFileName, False,
                                                 System.Text.Encoding.GetEncoding("shift_jis"))
-                sw.WriteLine(My.Resources.MyRes.fileTitleInterval & ",001")
-                sw.WriteLine(My.Resources.MyRes.fileTitleDate & "," & Format(myNow, "yyyy/MM/dd HH:mm:ss"))
-                sw.WriteLine("")
-                sw.WriteLine(My.Resources.MyRes.fileTitleValueClass)
-                sw.Write(s)
-                sw.Close()
-                sw.Dispose()
+                    sw.WriteLine(My.Resources.MyRes.fileTitleInterval & ",001")
+                    sw.WriteLine(My.Resources.MyRes.fileTitleDate & "," & Format(myNow, "yyyy/MM/dd HH:mm:ss"))
+                    sw.WriteLine("")
+                    sw.WriteLine(My.Resources.MyRes.fileTitleValueClass)
+                    sw.Write(s)
+                End Using
                 txtStartTime.Text = Format(myNow, "d") & " " & Format(myNow, "HH:mm:ss")
                 pbHasSaved = True
             Else
                 'If the file is already there then
-                Dim sw As System.IO.StreamWriter
-                sw = New System.IO.StreamWriter(psFileName, True,
+                Using sw As New System.IO.StreamWriter(psFileName, True,
                                                 System.Text.Encoding.GetEncoding("shift_jis"))
-                sw.Write(s)
-                sw.Close()
-                sw.Dispose()
+                    sw.Write(s)
+                End Using
             End If
             If Not IsNothing(poChartView) AndAlso Not poChartView.IsDisposed Then poChartView.SetRcvData(s.Replace(vbCrLf, ""))
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
 
     End Sub
@@ -482,8 +480,12 @@ Public Class RealTimeMode
             Dim port As String
             For Each port In ports
                 If port.ToString = commdlConst.gsPortName Then
-                    InitPort()
-                    SerialPort1.Open()
+                    ' A failed open leaves the port closed, so a later tick clears it and tries again.
+                    Try
+                        InitPort()
+                        SerialPort1.Open()
+                    Catch ex As Exception
+                    End Try
                     Exit For
                 End If
             Next

@@ -113,6 +113,22 @@ Public Class ChartViewTests
             End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AnotherFileReplacesTheGridAndIsPlottedWhole()
+        Dim sFile = Path.Combine(Path.GetTempPath(), "chartview_" & Guid.NewGuid().ToString("N") & ".dat")
+        File.WriteAllText(sFile, "識別,強度" & vbCrLf & "3.7,0999" & vbCrLf & "1.2,0050" & vbCrLf, Text.Encoding.GetEncoding("shift_jis"))
+        WithView("001", Rows(5),
+            Sub(v)
+                SelectRows(v, 1, 2, 3)
+                v.btnDrawbySelected.PerformClick()
+                v.SetFileName(sFile)
+                'A class-first header: strength still lands in the strength column
+                Assert.Equal({"999", "3.7", "50", "1.2"}, {Cell(v, 0, 1), Cell(v, 0, 2), Cell(v, 1, 1), Cell(v, 1, 2)})
+                Assert.Equal({"0", "1"}, Tags(v))
+            End Sub)
+        File.Delete(sFile)
+    End Sub
+
     Private Shared Sub MoveCursor(v As ChartView, dPosition As Double)
         Dim oArea = v.Chart1.ChartAreas(0)
         GetType(ChartView).GetMethod("Chart1_CursorPositionChanging", BindingFlags.NonPublic Or BindingFlags.Instance).

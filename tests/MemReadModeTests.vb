@@ -10,8 +10,8 @@ Public Class MemReadModeTests
     End Function
 
     ''' <summary>Opens the window as MainForm does and starts receiving; the caller shows it.</summary>
-    Private Shared Function StartMemRead(oSerial As SerialFixture, sBase As String) As MemReadMode
-        commdlConst.gsProductType = "OMX-MITEVEX"
+    Private Shared Function StartMemRead(oSerial As SerialFixture, sBase As String, Optional sProduct As String = "OMX-MITEVEX") As MemReadMode
+        commdlConst.gsProductType = sProduct
         commdlConst.gsPortName = oSerial.PortName
         Dim oForm As New MemReadMode
         oForm.Init()
@@ -79,6 +79,29 @@ Public Class MemReadModeTests
         End Using
         Assert.Equal("old", File.ReadAllText(sBase & "012.dat"))
         Assert.Equal("0123,3.5", File.ReadLines(sBase & "012_1.dat", poShiftJis).Last())
+    End Sub
+
+    <Fact>
+    Public Sub OlderModel_ClosedMidTransfer_SavesItsPartitionsWhenAsked()
+        Dim sBase = BaseName()
+        ' A first partition of 900 values, then the start of the second; END has not come yet.
+        Dim asLines = {"SR01", "", "010"}.Concat(Enumerable.Repeat("3,0100", 900)).Concat({"FEND", "SR01", "010", "2,0050"}).ToArray()
+        Using oSerial As New SerialFixture, oAnswer = Answerer(DialogResult.OK, DialogResult.Yes, DialogResult.OK)
+            Dim oForm = StartMemRead(oSerial, sBase, "OMX-SR")
+            Dim oClose As New Windows.Forms.Timer With {.Interval = 50}
+            AddHandler oClose.Tick, Sub()
+                                        If oForm.txtDataCount.Text <> asLines.Length.ToString() Then Return
+                                        oClose.Stop()
+                                        oForm.btnExitMS.PerformClick()
+                                    End Sub
+            oClose.Start()
+            oSerial.Feed(0, asLines)
+            oForm.ShowDialog()
+            Assert.Equal({My.Resources.MyRes.MSmbExitCaution, My.Resources.MyRes.MSmbSaveConfirm, My.Resources.MyRes.MSmbSaveComplete}, oAnswer.Messages)
+        End Using
+        Dim asFirst = File.ReadAllLines(sBase & "01.dat", poShiftJis)
+        Assert.Equal({"0," & My.Resources.MyRes.MSPartitionNumber, "0100,3", "FEND"}, {asFirst.First(), asFirst(4), asFirst.Last()})
+        Assert.Equal({"1," & My.Resources.MyRes.MSPartitionNumber, "0050,2"}, {File.ReadLines(sBase & "02.dat", poShiftJis).First(), File.ReadLines(sBase & "02.dat", poShiftJis).Last()})
     End Sub
 
     <Fact>

@@ -34,15 +34,27 @@ Public Class RealTimeModeTests
         Dim sFile = DataFile()
         Using oSerial As New SerialFixture
             Dim oForm = StartRecording(oSerial, sFile)
-            oSerial.Feed(50, "C1234,C37", "C0050,C12", "LOBAT", "C0100,C05")
-            Assert.True(ModalAnswerer.PumpUntil(Function() oForm.txtDataCount.Text = "4"))
+            oSerial.Feed(50, "C1234,C37", "C0050,C12", "LOBAT", "C0100,C05", "C0200,C99")
+            Assert.True(ModalAnswerer.PumpUntil(Function() oForm.txtDataCount.Text = "5"))
             StopRecording(oForm)
             Assert.True(oForm.HasSaved)
         End Using
         Dim asLines = File.ReadAllLines(sFile, poShiftJis)
         Assert.Equal(My.Resources.MyRes.fileTitleInterval & ",001", asLines(0))
         Assert.Matches("^" & My.Resources.MyRes.fileTitleDate & ",\d{4}/\d\d/\d\d \d\d:\d\d:\d\d$", asLines(1))
-        Assert.Equal({"", My.Resources.MyRes.fileTitleValueClass, "0999,3.7", "0050,1.2", "0100,0.5"}, asLines.Skip(2))
+        Assert.Equal({"", My.Resources.MyRes.fileTitleValueClass, "0999,3.7", "0050,1.2", "0100,0.5", "0200,--"}, asLines.Skip(2))
+    End Sub
+
+    <Fact>
+    Public Sub ReadingThatCannotBeSaved_IsReported()
+        Dim sFile = Path.Combine(Path.GetTempPath(), "rt-" & Guid.NewGuid().ToString("N"), "missing-folder.dat")
+        Using oSerial As New SerialFixture, oAnswer As New ModalAnswerer()
+            Dim oForm = StartRecording(oSerial, sFile)
+            oSerial.Feed(50, "C0010,C01")
+            Assert.True(ModalAnswerer.PumpUntil(Function() oAnswer.Messages.Count = 1))
+            StopRecording(oForm)
+            Assert.False(oForm.HasSaved)
+        End Using
     End Sub
 
     <Fact>
