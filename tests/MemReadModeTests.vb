@@ -101,7 +101,8 @@ Public Class MemReadModeTests
         End Using
         Dim asFirst = File.ReadAllLines(sBase & "01.dat", poShiftJis)
         Assert.Equal({"0," & My.Resources.MyRes.MSPartitionNumber, "0100,3", "FEND"}, {asFirst.First(), asFirst(4), asFirst.Last()})
-        Assert.Equal({"1," & My.Resources.MyRes.MSPartitionNumber, "0050,2"}, {File.ReadLines(sBase & "02.dat", poShiftJis).First(), File.ReadLines(sBase & "02.dat", poShiftJis).Last()})
+        Dim asSecond = File.ReadAllLines(sBase & "02.dat", poShiftJis)
+        Assert.Equal({"1," & My.Resources.MyRes.MSPartitionNumber, "0050,2"}, {asSecond.First(), asSecond.Last()})
     End Sub
 
     <Fact>
