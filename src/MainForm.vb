@@ -52,7 +52,7 @@ Public Class MainForm
             '
             'コンボボックスに候補をセット
             cobProducts.Items.Add("OMX-MITEVEX")
-            ' Setting the index raises cobPuroducts_SelectedIndexChanged, which fills
+            ' Setting the index raises cobProducts_SelectedIndexChanged, which fills
             ' commdlConst.gsProductType. The item must be added first, or the product check in
             ' both save modes stops the request.
             cobProducts.SelectedIndex = 0
@@ -98,7 +98,7 @@ Public Class MainForm
 
     End Sub
 
-    Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
+    Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
         Call GetAvailablePortNames()
     End Sub
 
@@ -335,7 +335,7 @@ Public Class MainForm
 
     End Sub
 
-    Private Sub cobPuroducts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cobProducts.SelectedIndexChanged
+    Private Sub cobProducts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cobProducts.SelectedIndexChanged
         '
         If IsNothing(cobProducts.SelectedItem) = False Then
             commdlConst.gsProductType = cobProducts.SelectedItem.ToString()
