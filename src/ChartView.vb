@@ -207,21 +207,19 @@ Public Class ChartView
         If s = "" Then Exit Sub
         Try
             Dim i As Integer
-            Dim j As Integer
-            Dim ln As String
-            Dim vl() As String
-            Dim nd As Integer
-            Dim str() As String
-            Dim str1 As String
-            Dim str2 As String
-            Dim str3() As String
-            Dim str4() As String
+            Dim nRow As Integer
+            Dim sLine As String
+            Dim sFields() As String
+            Dim nLayout As Integer
+            Dim sLines() As String
+            Dim sFirst As String
+            Dim sSecond As String
 
             ' The text is split on LF only and CR is stripped per line, so both CRLF and LF files
             ' parse.
-            str = s.Split(vbLf)
-            nd = 0
-            j = 0
+            sLines = s.Split(vbLf)
+            nLayout = 0
+            nRow = 0
             lblDate.Text = ""
             lblInterval.Text = ""
             dgvPlotData.Rows.Clear()
@@ -230,105 +228,103 @@ Public Class ChartView
             pdtMeasDate = Nothing
             pnInterval = 1
             'dataファイルを分解するオブジェクト。
-            For i = 0 To str.Count - 1
-                ln = str(i).Replace(vbCr, "")
-                If ln = "" Then Continue For
+            For i = 0 To sLines.Count - 1
+                sLine = sLines(i).Replace(vbCr, "")
+                If sLine = "" Then Continue For
 
-                vl = ln.Split(",") 'valファイルを1行づつ処理
+                sFields = sLine.Split(",") 'valファイルを1行づつ処理
 
                 ' A bare date is accepted only on the very first line. It resets the interval to 1
                 ' second.
-                If vl.Count = 1 Then   '計測日時が入力されている
+                If sFields.Count = 1 Then   '計測日時が入力されている
                     If i = 0 Then
-                        If vl(0) <> "" Then
-                            If IsDate(vl(0)) Then
-                                lblDate.Text = vl(0)
-                                pdtMeasDate = vl(0)
+                        If sFields(0) <> "" Then
+                            If IsDate(sFields(0)) Then
+                                lblDate.Text = sFields(0)
+                                pdtMeasDate = sFields(0)
                                 pnInterval = 1
                                 lblInterval.Text = pnInterval.ToString
                             End If
                         End If
                     End If
-                ElseIf vl.Count = 2 Then   'データ項目ラベル数
-                    If vl(0) <> "" Then
-                        If IsNumeric(vl(0)) Then
+                ElseIf sFields.Count = 2 Then   'データ項目ラベル数
+                    If sFields(0) <> "" Then
+                        If IsNumeric(sFields(0)) Then
                             ' A value with a decimal point keeps one decimal, e.g. "3.14" becomes
                             ' "3.1". Whole numbers stay integral. Non-numeric text such as "--" is
                             ' kept as is.
-                            If InStr(vl(0), ".") <> 0 Then
-                                str1 = Format(Val(vl(0)), "0.0")
+                            If InStr(sFields(0), ".") <> 0 Then
+                                sFirst = Format(Val(sFields(0)), "0.0")
                             Else
-                                str1 = Format(Val(vl(0)), "0")
+                                sFirst = Format(Val(sFields(0)), "0")
                             End If
                         Else
-                            str1 = vl(0)
+                            sFirst = sFields(0)
                         End If
                     Else
-                        str1 = vl(0)
+                        sFirst = sFields(0)
                     End If
-                    If vl(1) <> "" Then
-                        If IsNumeric(vl(1)) Then
-                            If InStr(vl(1), ".") <> 0 Then
-                                str2 = Format(Val(vl(1)), "0.0")
+                    If sFields(1) <> "" Then
+                        If IsNumeric(sFields(1)) Then
+                            If InStr(sFields(1), ".") <> 0 Then
+                                sSecond = Format(Val(sFields(1)), "0.0")
                             Else
-                                str2 = Format(Val(vl(1)), "0")
+                                sSecond = Format(Val(sFields(1)), "0")
                             End If
                         Else
-                            str2 = vl(1)
+                            sSecond = sFields(1)
                         End If
                     Else
-                        str2 = vl(1)
+                        sSecond = sFields(1)
                     End If
-                    ' Once a header has set nd, every later two-field line is a data row and the
-                    ' date and interval checks are no longer reached. Those lines must therefore
+                    ' Once a header has set nLayout, every later two-field line is a data row and
+                    ' the date and interval checks are no longer reached. Those lines must therefore
                     ' come before the header.
-                    If nd = 1 Then      '強度、分類の順番
-                        str3 = New String() {MakeTimeValue(j), str1, str2}
-                        dgvPlotData.Rows.Add(str3)
-                        j += 1
-                    ElseIf nd = 2 Then   '識別、強度
+                    If nLayout = 1 Then      '強度、分類の順番
+                        dgvPlotData.Rows.Add(MakeTimeValue(nRow), sFirst, sSecond)
+                        nRow += 1
+                    ElseIf nLayout = 2 Then   '識別、強度
                         ' In this layout the order is swapped so the grid always has strength
                         ' first, then class.
-                        str4 = New String() {MakeTimeValue(j), str2, str1}
-                        dgvPlotData.Rows.Add(str4)
-                        j += 1
-                    ElseIf (InStr(ln, "計測日時") Or InStr(ln, "Measuring date")) Then
-                        If vl(1) <> "" Then
-                            If IsDate(vl(1)) Then
-                                pdtMeasDate = ConvertJPTime(vl(1))
+                        dgvPlotData.Rows.Add(MakeTimeValue(nRow), sSecond, sFirst)
+                        nRow += 1
+                    ElseIf (InStr(sLine, "計測日時") Or InStr(sLine, "Measuring date")) Then
+                        If sFields(1) <> "" Then
+                            If IsDate(sFields(1)) Then
+                                pdtMeasDate = ConvertJPTime(sFields(1))
                                 lblDate.Text = Format(pdtMeasDate, "d") & " " & Format(pdtMeasDate, "HH:mm:ss")
                             Else
                                 ' When the date is not readable, the current time is used so the
                                 ' date-time axis still has a start.
                                 pdtMeasDate = Now()
-                                lblDate.Text = vl(1)
+                                lblDate.Text = sFields(1)
                             End If
                         Else
                             pdtMeasDate = Now()
-                            lblDate.Text = vl(1)
+                            lblDate.Text = sFields(1)
                         End If
-                    ElseIf (InStr(ln, "周期(秒)") Or InStr(ln, "Interval(sec")) Then
+                    ElseIf (InStr(sLine, "周期(秒)") Or InStr(sLine, "Interval(sec")) Then
                         ' Lines labelled 収集周期(秒) or Interval(sec carry the value in the second
                         ' field. Other 周期(秒) lines carry it in the first.
-                        If (InStr(ln, "収集周期(秒)") Or InStr(ln, "Interval(sec")) Then
+                        If (InStr(sLine, "収集周期(秒)") Or InStr(sLine, "Interval(sec")) Then
                             Try
-                                pnInterval = CInt(vl(1))
+                                pnInterval = CInt(sFields(1))
                                 lblInterval.Text = pnInterval.ToString
                             Catch ex As Exception
-                                lblInterval.Text = vl(1)
+                                lblInterval.Text = sFields(1)
                             End Try
                         Else
                             Try
-                                pnInterval = CInt(vl(0))
+                                pnInterval = CInt(sFields(0))
                                 lblInterval.Text = pnInterval.ToString
                             Catch ex As Exception
-                                lblInterval.Text = vl(0)
+                                lblInterval.Text = sFields(0)
                             End Try
                         End If
-                    ElseIf InStr(ln, "識別,強度") Then
-                        nd = 2
-                    ElseIf (InStr(ln, "Strength") Or InStr(ln, "強度")) Then
-                        nd = 1
+                    ElseIf InStr(sLine, "識別,強度") Then
+                        nLayout = 2
+                    ElseIf (InStr(sLine, "Strength") Or InStr(sLine, "強度")) Then
+                        nLayout = 1
                     End If
                 End If
             Next
@@ -422,7 +418,7 @@ Public Class ChartView
                 Chart1.Series(0).XValueType = ChartValueType.Int32
                 Chart1.Series(1).XValueType = ChartValueType.Int32
             End If
-            Dim s As String = ""
+            Dim sPrevClass As String = ""
             For n = 0 To dgvPlotData.Rows.Count - 1        'Rowsから値を取得する。
                 ' Tag "1" is set on rows chosen by btnDrawbySelected. When pbShowAll is True,
                 ' every row is plotted regardless of Tag.
@@ -434,10 +430,10 @@ Public Class ChartView
                     Chart1.Series(1).Points.AddXY(dgvPlotData.Rows(n).Cells(Me.clmDateTime.Index).Value, dgvPlotData.Rows(n).Cells(Me.clmClass.Index).Value)
                     Chart1.Series(1).Points.Last.Tag = CStr(n)
                     'Nothing/zizroをグラフ表示から消す。
-                    If dgvPlotData.Rows(n).Cells(Me.clmClass.Index).Value = "--" Or s = "--" Then
+                    If dgvPlotData.Rows(n).Cells(Me.clmClass.Index).Value = "--" Or sPrevClass = "--" Then
                         Chart1.Series(1).Points.Last.Color = Color.Transparent
                     End If
-                    s = dgvPlotData.Rows(n).Cells(Me.clmClass.Index).Value.ToString
+                    sPrevClass = dgvPlotData.Rows(n).Cells(Me.clmClass.Index).Value.ToString
                 End If
             Next
 
@@ -590,14 +586,14 @@ Public Class ChartView
     Private Sub Chart1_CursorPositionChanging(sender As Object, e As CursorEventArgs) Handles Chart1.CursorPositionChanging
         Try
             Dim nRow As Integer
-            Dim nd As Integer
+            Dim nPoint As Integer
             ' Points are added with text X values, which the chart places at 1, 2, 3 and so on.
             ' Subtracting one gives the point index.
-            nd = CInt(e.NewPosition - 1)
-            If nd >= 0 And nd < Me.Chart1.Series(0).Points.Count Then
+            nPoint = CInt(e.NewPosition - 1)
+            If nPoint >= 0 And nPoint < Me.Chart1.Series(0).Points.Count Then
                 ' The Tag gives the grid row behind the point. The Tag string is converted to
                 ' Integer here.
-                nRow = Me.Chart1.Series(0).Points(nd).Tag
+                nRow = Me.Chart1.Series(0).Points(nPoint).Tag
             Else
                 Exit Sub
             End If
@@ -670,7 +666,6 @@ Public Class ChartView
 
             papr = CType(My.Settings.nPaperSize, System.Drawing.Printing.PaperKind)
 
-            Dim bFlg As Boolean = False
             ' Uses the saved paper kind only if the printer offers it. Otherwise the current paper
             ' size stays.
             For Each pap In Chart1.Printing.PrintDocument.PrinterSettings.PaperSizes
@@ -706,27 +701,27 @@ Public Class ChartView
     ''' 18-19. Separators can be any character but must sit at those positions.
     ''' </summary>
     Private Function ConvertJPTime(ByVal s As String) As Date
-        Dim n As Integer
-        Dim mm As Integer
-        Dim dd As Integer
-        Dim h As Integer
-        Dim m As Integer
-        Dim se As Integer
-        Dim sdt As Date
+        Dim nYear As Integer
+        Dim nMonth As Integer
+        Dim nDay As Integer
+        Dim nHour As Integer
+        Dim nMinute As Integer
+        Dim nSecond As Integer
+        Dim dt As Date
         Try
-            n = Mid(s, 1, 4)
-            mm = Mid(s, 6, 2)
-            dd = Mid(s, 9, 2)
-            h = Mid(s, 12, 2)
-            m = Mid(s, 15, 2)
-            se = Mid(s, 18, 2)
+            nYear = Mid(s, 1, 4)
+            nMonth = Mid(s, 6, 2)
+            nDay = Mid(s, 9, 2)
+            nHour = Mid(s, 12, 2)
+            nMinute = Mid(s, 15, 2)
+            nSecond = Mid(s, 18, 2)
 
-            sdt = DateSerial(n, mm, dd)
+            dt = DateSerial(nYear, nMonth, nDay)
 
-            sdt = sdt.AddHours(h)
-            sdt = sdt.AddMinutes(m)
-            sdt = sdt.AddSeconds(se)
-            Return sdt
+            dt = dt.AddHours(nHour)
+            dt = dt.AddMinutes(nMinute)
+            dt = dt.AddSeconds(nSecond)
+            Return dt
         Catch ex As Exception
             ' Returns Nothing, which for Date is its default value, when any field is missing or
             ' out of range.
