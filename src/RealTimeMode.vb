@@ -254,9 +254,6 @@ Public Class RealTimeMode
         ' to drop back to False before closing the port.
         pbRcvThd = True
 
-        Dim s As String = ""
-        Dim t As String = ""
-
         Try
             Do While SerialPort1.BytesToRead <> 0
                 Dim DelegateParms(0) As Object
@@ -276,8 +273,7 @@ Public Class RealTimeMode
                         Me.Invoke(New Delegate_RcvDataToTextFile(AddressOf RcvDataToTextFile), DelegateParms)
                     End If
 
-                    t = Mid(psReceiveBuf, nPos + 1)
-                    psReceiveBuf = t
+                    psReceiveBuf = Mid(psReceiveBuf, nPos + 1)
                     nPos = InStr(psReceiveBuf, vbLf)
                 Loop
             Loop
@@ -329,10 +325,9 @@ Public Class RealTimeMode
             ElseIf gsProductType = "OMX-SR" Then
 
                 If s <> "" Then
-                    Dim arBuf As String = s
                     ' With two or more fields the first two are swapped, so "A,B" is written as
                     ' "B,A".
-                    arData = arBuf.Split(",")
+                    arData = s.Split(",")
                     If arData.Count >= 2 Then
                         sBuf = arData(0)
                         arData(0) = arData(1)
@@ -363,8 +358,7 @@ Public Class RealTimeMode
                 End If
 
                 If s <> "" Then
-                    Dim arBuf As String = s
-                    arData = arBuf.Split(",")
+                    arData = s.Split(",")
                     If arData.Count >= 1 Then
                         ' Only the first field is kept.
                         s = arData(ValueClassPos.Value)
@@ -396,8 +390,7 @@ Public Class RealTimeMode
                 Else
                     s = s.Replace("C", "").Replace(",99", ",--")
 
-                    Dim arBuf As String = s
-                    arData = arBuf.Split(",")
+                    arData = s.Split(",")
 
                     ' Example: "1234,37" becomes "0999,3.7". The value is capped at 999 and padded
                     ' to four digits. The class is capped at 50 and shown as tenths.
