@@ -168,8 +168,6 @@ Public Class MemReadMode
         ' two reads is joined before it is dispatched.
         Static sData As String
         Dim nPos As Integer
-        Dim sRet As String = ""
-        Dim sbuf As String = ""
         Dim data() As Object
 
         If SerialPort1.IsOpen = False Then
@@ -204,8 +202,7 @@ Public Class MemReadMode
                         ' UI thread, so lines reach psRcvBuf in arrival order.
                         Me.Invoke(New Delegate_RcvDataToTextFile(AddressOf RcvDataToTextFile), data)
                     End If
-                    sbuf = Mid(sData, nPos + 1)
-                    sData = sbuf
+                    sData = Mid(sData, nPos + 1)
                 Loop
             End While
         Catch ioe As IO.IOException
@@ -317,7 +314,6 @@ Public Class MemReadMode
     End Sub
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         Dim n As Integer
-        Dim s As String
 
         ' A port found closed is disposed, so the next InitPort creates a fresh one.
         If IsNothing(SerialPort1) = False Then
@@ -453,8 +449,7 @@ Public Class MemReadMode
             End If
             ' When saving failed, the data stays buffered and closing offers to save it again.
             If bSaved Then
-                s = My.Resources.MyRes.MSmbSaveComplete
-                commdlConst.ShowMsgBox(s, MsgBoxStyle.Information, My.Resources.MyRes.MSmbSaveTitle)
+                commdlConst.ShowMsgBox(My.Resources.MyRes.MSmbSaveComplete, MsgBoxStyle.Information, My.Resources.MyRes.MSmbSaveTitle)
                 psRcvBuf = ""
             End If
             Me.Close()
@@ -474,9 +469,9 @@ Public Class MemReadMode
             Me.Refresh()
 
             Dim i As Integer
-            Dim sBuff() As String
+            Dim sLines() As String
             Dim sSaveData As String = ""
-            Dim sTmp() As String
+            Dim sFields() As String
             Dim nSeq As Integer = 0
             Dim sbuf As String = ""
             Dim nValue As Integer
@@ -486,26 +481,26 @@ Public Class MemReadMode
             ' Passing a String to Split narrows it to its first Char, so the buffer is split on CR
             ' alone. Records only come apart if each received line kept its CR, and the receive
             ' loop leaves it in place because it strips only the LF.
-            sBuff = psRcvBuf.Split(vbCrLf)
+            sLines = psRcvBuf.Split(vbCrLf)
 
             nSeq = 0
             sFileName = ""
 
             ' The loop stops at UBound - 1, so the last piece is never parsed. That piece is empty
             ' when the buffer ends in CR, and an unterminated line otherwise.
-            For i = 0 To UBound(sBuff) - 1
-                If sBuff(i) <> "" Then
-                    If Microsoft.VisualBasic.Left(sBuff(i), 1) = CODE_ID Then		'データヘッダの場合
+            For i = 0 To UBound(sLines) - 1
+                If sLines(i) <> "" Then
+                    If Microsoft.VisualBasic.Left(sLines(i), 1) = CODE_ID Then		'データヘッダの場合
                         lblLamp.Text = My.Resources.MyRes.MSlblStatSaving & System.IO.Path.GetFileName(sFileName)
                         lblLamp.Refresh()
 
-                        sTmp = sBuff(i).Split(",")
+                        sFields = sLines(i).Split(",")
                         'Header情報
-                        sSaveData = My.Resources.MyRes.MSDeviceNumber + "," + sTmp(HeaderInfoPos.ID).Replace(CODE_ID, "") + vbCrLf
+                        sSaveData = My.Resources.MyRes.MSDeviceNumber + "," + sFields(HeaderInfoPos.ID).Replace(CODE_ID, "") + vbCrLf
 
                         ' The N field selects the file number, and an empty or non-numeric field
                         ' gives 0. "N12" is saved as base012.dat.
-                        sbuf = (sTmp(HeaderInfoPos.hNumber).Replace("N", ""))
+                        sbuf = sFields(HeaderInfoPos.hNumber).Replace("N", "")
                         If sbuf <> "" Then
                             If IsNumeric(sbuf) Then
                                 nSeq = CInt(sbuf)
@@ -516,40 +511,40 @@ Public Class MemReadMode
                             nSeq = 0
                         End If
                         sSaveData &= My.Resources.MyRes.MSDataNumber & "," & sbuf & vbCrLf
-                        sSaveData &= My.Resources.MyRes.fileTitleInterval & "," & sTmp(HeaderInfoPos.hInterval).Replace("S", "") & vbCrLf
+                        sSaveData &= My.Resources.MyRes.fileTitleInterval & "," & sFields(HeaderInfoPos.hInterval).Replace("S", "") & vbCrLf
 
                         ' The year field holds two digits, and "20" is prefixed to make four.
                         ' Minutes reuse the letter M, so the fields are told apart only by
                         ' position.
-                        sSaveData &= My.Resources.MyRes.fileTitleDate & ",20" & sTmp(HeaderInfoPos.hYear).Replace("Y", "") & "/"
-                        sSaveData &= sTmp(HeaderInfoPos.hMonth).Replace("M", "") & "/"
-                        sSaveData &= sTmp(HeaderInfoPos.hDay).Replace("D", "") & " "
-                        sSaveData &= sTmp(HeaderInfoPos.hHour).Replace("H", "") & ":"
-                        sSaveData &= sTmp(HeaderInfoPos.hMinutes).Replace("M", "") & ":00" & vbCrLf
+                        sSaveData &= My.Resources.MyRes.fileTitleDate & ",20" & sFields(HeaderInfoPos.hYear).Replace("Y", "") & "/"
+                        sSaveData &= sFields(HeaderInfoPos.hMonth).Replace("M", "") & "/"
+                        sSaveData &= sFields(HeaderInfoPos.hDay).Replace("D", "") & " "
+                        sSaveData &= sFields(HeaderInfoPos.hHour).Replace("H", "") & ":"
+                        sSaveData &= sFields(HeaderInfoPos.hMinutes).Replace("M", "") & ":00" & vbCrLf
 
                         sSaveData &= vbCrLf
                         sSaveData &= My.Resources.MyRes.fileTitleValueClass & vbCrLf
 
-                    ElseIf Microsoft.VisualBasic.Left(sBuff(i), 1) = CODE_DATA Then
+                    ElseIf Microsoft.VisualBasic.Left(sLines(i), 1) = CODE_DATA Then
 
-                        sTmp = sBuff(i).Split(",")
+                        sFields = sLines(i).Split(",")
                         Select Case commdlConst.gsProductType
                             Case "OMX-SRM"
                                 ' For OMX-SRM the value is left-padded to four digits with a
                                 ' decimal point before the last: "C123" → "0123" → "012.3". Longer
                                 ' values keep only the last four digits.
-                                sbuf = Microsoft.VisualBasic.Right("0000" & sTmp(ValueClassPos.Value).Replace(CODE_DATA, ""), 4)
-                                sTmp(ValueClassPos.Value) = Mid(sbuf, 1, 3) & "." & Mid(sbuf, 4, 1)
+                                sbuf = Microsoft.VisualBasic.Right("0000" & sFields(ValueClassPos.Value).Replace(CODE_DATA, ""), 4)
+                                sFields(ValueClassPos.Value) = Mid(sbuf, 1, 3) & "." & Mid(sbuf, 4, 1)
                                 ' Class C99 is written as "--" once the C is removed.
-                                If sTmp(ValueClassPos.Cls) = "C99" Then
-                                    sTmp(ValueClassPos.Cls) = "C--"
+                                If sFields(ValueClassPos.Cls) = "C99" Then
+                                    sFields(ValueClassPos.Cls) = "C--"
                                 End If
 
-                                sSaveData &= sTmp(ValueClassPos.Value) & ","        'Value
-                                sSaveData &= sTmp(ValueClassPos.Cls).Replace(CODE_DATA, "") & vbCrLf        'Class
+                                sSaveData &= sFields(ValueClassPos.Value) & ","        'Value
+                                sSaveData &= sFields(ValueClassPos.Cls).Replace(CODE_DATA, "") & vbCrLf        'Class
 
                             Case "OMX-TDM"
-                                sSaveData &= sTmp(ValueClassPos.Value).Replace(CODE_DATA, "") & vbCrLf        'Value
+                                sSaveData &= sFields(ValueClassPos.Value).Replace(CODE_DATA, "") & vbCrLf        'Value
 
                             Case "OMX-MITEVEX"
                                 ' For OMX-MITEVEX the value is capped at 999 and written with four
@@ -557,19 +552,19 @@ Public Class MemReadMode
                                 ' divided by 10, so C35 gives 3.5 and C70 gives 5.0. CInt throws
                                 ' on non-numeric text, which ends the whole save in the outer
                                 ' Catch.
-                                nValue = CInt(sTmp(ValueClassPos.Value).Replace(CODE_DATA, ""))
+                                nValue = CInt(sFields(ValueClassPos.Value).Replace(CODE_DATA, ""))
                                 If nValue > 999 Then nValue = 999
-                                sTmp(ValueClassPos.Value) = Format(nValue, "0000")
+                                sFields(ValueClassPos.Value) = Format(nValue, "0000")
 
-                                nValue = CInt(sTmp(ValueClassPos.Cls).Replace(CODE_DATA, ""))
+                                nValue = CInt(sFields(ValueClassPos.Cls).Replace(CODE_DATA, ""))
                                 If nValue > 50 Then nValue = 50
-                                sTmp(ValueClassPos.Cls) = Format(nValue / 10, "0.0")
+                                sFields(ValueClassPos.Cls) = Format(nValue / 10, "0.0")
 
-                                sSaveData &= sTmp(ValueClassPos.Value).Replace(CODE_DATA, "") & ","        'Value
-                                sSaveData &= sTmp(ValueClassPos.Cls).Replace(CODE_DATA, "") & vbCrLf        'Class
+                                sSaveData &= sFields(ValueClassPos.Value).Replace(CODE_DATA, "") & ","        'Value
+                                sSaveData &= sFields(ValueClassPos.Cls).Replace(CODE_DATA, "") & vbCrLf        'Class
                         End Select
 
-                    ElseIf Microsoft.VisualBasic.Left(sBuff(i), 1) = CODE_SEPARATE Then
+                    ElseIf Microsoft.VisualBasic.Left(sLines(i), 1) = CODE_SEPARATE Then
 
                         ' Z closes a series: the accumulated header and values go to a new file
                         ' named from its N number.
@@ -631,9 +626,9 @@ Public Class MemReadMode
             Me.Refresh()
 
             Dim nCnt As Integer
-            Dim sBuff() As String
+            Dim sLines() As String
             Dim sSaveData As String
-            Dim sTmp() As String
+            Dim sFields() As String
             Dim bHead As Boolean
             Dim nSeq As Integer
             Dim nPartition As Integer
@@ -642,7 +637,7 @@ Public Class MemReadMode
 
             sSaveData = ""
 
-            sBuff = psRcvBuf.Split(vbCrLf)
+            sLines = psRcvBuf.Split(vbCrLf)
 
             bHead = True
             nPartition = 1
@@ -650,12 +645,12 @@ Public Class MemReadMode
             nCount = 0
             sLastFile = ""
             ' Unlike SaveMemData, every piece, including the last, is examined.
-            For nCnt = 0 To sBuff.Count - 1
+            For nCnt = 0 To sLines.Count - 1
                 ' The line right after the start, and after each TERM, is skipped.
                 If bHead Then
                     bHead = False
-                ElseIf sBuff(nCnt) = CODE_TERM Then             'ファイル終端
-                    sSaveData &= "FEND" & vbCrLf
+                ElseIf sLines(nCnt) = CODE_TERM Then             'ファイル終端
+                    sSaveData &= CODE_FEND & vbCrLf
 
                     sFileName = MakeNewFileNameOld(nPartition)
                     If sFileName = "" Then
@@ -676,15 +671,15 @@ Public Class MemReadMode
                     bHead = True
 
                     ' Each partition takes one sequence number per 1636 values, plus one.
-                    nSeq += (((nCount \ 1636) + 1))
+                    nSeq += (nCount \ 1636) + 1
                     nCount = 0
 
 
-                ElseIf sBuff(nCnt) = CODE_END_OLD Then      'データ終端
+                ElseIf sLines(nCnt) = CODE_END_OLD Then      'データ終端
                     ' END is appended to the last partition file written. If there is none yet, it
                     ' stays in sSaveData and is saved to a new file after the loop.
                     If sSaveData <> "" Then
-                        sSaveData &= sBuff(nCnt) & vbCrLf
+                        sSaveData &= sLines(nCnt) & vbCrLf
                         If sLastFile <> "" Then
                             Dim sw As New System.IO.StreamWriter(sLastFile, True, System.Text.Encoding.GetEncoding("shift_jis"))
                             sw.Write(sSaveData)
@@ -694,12 +689,12 @@ Public Class MemReadMode
                         End If
                     End If
 
-                ElseIf sBuff(nCnt).Length = 3 Then      '最初（ファイル先頭）
+                ElseIf sLines(nCnt).Length = 3 Then      '最初（ファイル先頭）
                     'Header情報
                     sSaveData &= Hex(nSeq).ToUpper & "," & My.Resources.MyRes.MSPartitionNumber & vbCrLf
                     ' A three-character line opens a partition. It is written as the interval,
                     ' preceded by nSeq in hexadecimal.
-                    sSaveData &= My.Resources.MyRes.fileTitleInterval & "," & sBuff(nCnt) & vbCrLf & vbCrLf
+                    sSaveData &= My.Resources.MyRes.fileTitleInterval & "," & sLines(nCnt) & vbCrLf & vbCrLf
                     sSaveData &= My.Resources.MyRes.fileTitleValueClass & vbCrLf
 
                     ' This is also called at the header, so nPartition may already be advanced
@@ -707,14 +702,14 @@ Public Class MemReadMode
                     sFileName = MakeNewFileNameOld(nPartition)
                     lblLamp.Text = My.Resources.MyRes.MSlblStatSaving & System.IO.Path.GetFileName(sFileName)
 
-                ElseIf sBuff(nCnt) <> "" Then
-                    sTmp = sBuff(nCnt).Split(",")
-                    If sTmp.Count >= 2 Then     'OMX-SR Value, Class
+                ElseIf sLines(nCnt) <> "" Then
+                    sFields = sLines(nCnt).Split(",")
+                    If sFields.Count >= 2 Then     'OMX-SR Value, Class
                         ' The first two fields are written in reverse order, so "a,b" becomes
                         ' "b,a". Any further fields are dropped.
-                        sSaveData &= sTmp(1) & "," & sTmp(0) & vbCrLf
+                        sSaveData &= sFields(1) & "," & sFields(0) & vbCrLf
                     Else
-                        sSaveData &= sBuff(nCnt) & vbCrLf
+                        sSaveData &= sLines(nCnt) & vbCrLf
                     End If
                     nCount += 1
                 End If
