@@ -64,7 +64,7 @@ Public Class MemReadMode
 
     End Sub
 
-    Private Delegate Sub Delegate_RcvDataToTextFile(ByVal data As Object)
+    Private Delegate Sub Delegate_RcvDataToBuffer(ByVal data As Object)
 
     Private Sub btnExitMS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnExitMS.Click
         Me.Close()
@@ -198,9 +198,9 @@ Public Class MemReadMode
                     If (pbFormClosing = False) Then
                         pnRcvCnt += 1
 
-                        ' Invoke blocks this serial thread until RcvDataToTextFile finishes on the
+                        ' Invoke blocks this serial thread until RcvDataToBuffer finishes on the
                         ' UI thread, so lines reach psRcvBuf in arrival order.
-                        Me.Invoke(New Delegate_RcvDataToTextFile(AddressOf RcvDataToTextFile), data)
+                        Me.Invoke(New Delegate_RcvDataToBuffer(AddressOf RcvDataToBuffer), data)
                     End If
                     sData = Mid(sData, nPos + 1)
                 Loop
@@ -214,7 +214,7 @@ Public Class MemReadMode
     End Sub
 
     '受信したデータをテキストボックスに書きこむ
-    Private Sub RcvDataToTextFile(ByVal data As String)
+    Private Sub RcvDataToBuffer(ByVal data As String)
         Try
             ' Only the first line is checked. For models other than OMX-SR it must start with I,
             ' otherwise the timer later offers a restart. Data is still buffered meanwhile.
