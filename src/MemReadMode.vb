@@ -117,13 +117,7 @@ Public Class MemReadMode
         If psRcvBuf <> "" Then
             nRet = commdlConst.ShowMsgBox(My.Resources.MyRes.MSmbSaveConfirm, MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, My.Resources.MyRes.MSmbSaveTitle)
             If nRet = MsgBoxResult.Yes Then
-                Dim bSaved As Boolean
-                If commdlConst.gsProductType = "OMX-SR" Then
-                    bSaved = SaveOldMemData()
-                Else
-                    bSaved = SaveMemData()
-                End If
-                If bSaved Then
+                If SaveReceivedData() Then
                     commdlConst.ShowMsgBox(My.Resources.MyRes.MSmbSaveComplete, MsgBoxStyle.Information, My.Resources.MyRes.MSmbSaveTitle)
                 End If
             End If
@@ -441,20 +435,24 @@ Public Class MemReadMode
             lblLamp.BackColor = Color.Orange
             Me.Refresh()
 
-            Dim bSaved As Boolean
-            If commdlConst.gsProductType = "OMX-SR" Then
-                bSaved = SaveOldMemData()
-            Else
-                bSaved = SaveMemData()
-            End If
             ' When saving failed, the data stays buffered and closing offers to save it again.
-            If bSaved Then
+            If SaveReceivedData() Then
                 commdlConst.ShowMsgBox(My.Resources.MyRes.MSmbSaveComplete, MsgBoxStyle.Information, My.Resources.MyRes.MSmbSaveTitle)
                 psRcvBuf = ""
             End If
             Me.Close()
         End If
     End Sub
+
+    ''' <summary>
+    ''' OMX-SR's partitioned dump goes to SaveOldMemData, every other model's to SaveMemData.
+    ''' </summary>
+    Private Function SaveReceivedData() As Boolean
+        If commdlConst.gsProductType = "OMX-SR" Then
+            Return SaveOldMemData()
+        End If
+        Return SaveMemData()
+    End Function
 
     Private Function SaveMemData() As Boolean
         Dim bRes As Boolean = False
